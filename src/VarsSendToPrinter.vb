@@ -940,6 +940,26 @@ Module VarsSendToPrinter
 
     End Sub
 
+    ''' <summary>
+    ''' The symbologies by their ESC/POS GS k number (function A, 0 to 6, where one exists).
+    ''' </summary>
+    Const UPCA As Integer = 0, EAN13 As Integer = 2, EAN8 As Integer = 3, CODE39 As Integer = 4, I2of5 As Integer = 5, Codabar As Integer = 6
+    Const CODE93 As Integer = 72, Extended93 As Integer = 72, Code128C As Integer = 73
+    ''' <summary>
+    ''' Ends the data of a GS k function A barcode.
+    ''' </summary>
+    ReadOnly BCD0D As String = Chr(0)
+
+    ''' <summary>
+    ''' The GS k symbology byte: function A (data ended by BCD0D) or function B (data led by its
+    ''' length).
+    ''' </summary>
+    Class BCDTYPE
+        Public Const I2OF5 As String = ChrW(5), CODABAR As String = ChrW(6)
+        Public Const UPCA As String = ChrW(65), EAN13 As String = ChrW(67), EAN8 As String = ChrW(68), CODE39 As String = ChrW(69)
+        Public Const CODE93 As String = ChrW(72), EXTENDED93 As String = ChrW(72), CODE128C As String = ChrW(73)
+    End Class
+
     Sub CodigoBarras(ByVal num As String)
 
         Dim intAlto As Integer

@@ -319,4 +319,11 @@ Partial Module VarsSubsFuncs
         ' Under UAC a non-elevated token returns False even for an administrator account.
         Return wp.IsInRole(WindowsBuiltInRole.Administrator)
     End Function
+
+    ''' <summary>
+    ''' Password of the backups screen. It changes every day: the date as yyMMdd times 7, last six digits.
+    ''' </summary>
+    Public Function Calcular_PassJalsanix() As String
+        Return (CLng(Date.Today.ToString("yyMMdd")) * 7 Mod 1000000).ToString("000000")
+    End Function
 End Module
