@@ -637,6 +637,7 @@ Termina:
                             ' "000042".
                             OldlastFlx = strLastFolio.PadLeft(6, "0")
                             SaveFolCdx(row("Pointer"), row("Folio"), OldlastFlx, row("Terminal"))
+                            lstFolios.Add(OldlastFlx)
                             folMod += 1
 
                             row("Folio") = OldlastFlx
@@ -852,6 +853,7 @@ Termina:
                 mStrOrdSourceFile = mStrTmpDir & "\" & "Order1.que"
                 Try
                     Dim swB As New StreamWriter(mStrOrdSourceFile, False, System.Text.Encoding.GetEncoding(850))
+                    swB.NewLine = vbCrLf
                     For Each it As String In listOrderQ
                         swB.WriteLine(it)
                     Next
@@ -901,6 +903,7 @@ Termina:
             If bolError = False Then
                 Try
                     Dim swB As New StreamWriter(mStrOrdSourceFile, False, System.Text.Encoding.GetEncoding(850))
+                    swB.NewLine = vbCrLf
                     For Each it As String In listOrderQ
                         swB.WriteLine(it)
                     Next

@@ -106,7 +106,7 @@ Public Module Ui
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim text As String = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
                 Messages.Add(text)
-                Console.WriteLine("MSG: " & text)
+                Console.WriteLine("MSG: " & Left(text, 300))
                 Console.Out.Flush()
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
             ElseIf f.GetType() Is GetType(Form) AndAlso f.Modal Then
