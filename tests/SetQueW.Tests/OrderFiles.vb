@@ -37,11 +37,11 @@ Public Module OrderFiles
     End Function
 
     ''' <summary>
-    ''' A day: pointer 1 the header, then each bill followed by its item and its payment. Folios
-    ''' "000101", "" (none), "000102", "W000" (damaged: 2496000), "000104".
+    ''' A day: pointer 1 the header, then each bill followed by its item and its payment. Folios by
+    ''' default "000101", "" (none), "000102", "W000" (damaged: 2496000), "000104".
     ''' </summary>
-    Public Function Day(Optional skipPointer As Integer = 0) As String()
-        Dim folios() As String = {"000101", "", "000102", "W000", "000104"}
+    Public Function Day(Optional skipPointer As Integer = 0, Optional folios() As String = Nothing) As String()
+        folios = If(folios, {"000101", "", "000102", "W000", "000104"})
         Dim records As New List(Of String)
         Dim pointer As Integer = 2
         For i As Integer = 0 To folios.Length - 1

@@ -14,7 +14,7 @@ Public Class OrderJobsTests
         Return frm
     End Function
 
-    Private Shared Function GridFolios(frm As FrmSetQue) As Dictionary(Of Integer, String)
+    Friend Shared Function GridFolios(frm As FrmSetQue) As Dictionary(Of Integer, String)
         Return frm.DGVOrders.Rows.Cast(Of DataGridViewRow).ToDictionary(Function(r) CInt(r.Cells("Rec").Value), Function(r) CStr(r.Cells("Folio").Value))
     End Function
 
@@ -121,5 +121,98 @@ Public Class OrderJobsTests
         Assert.Equal(String.Join("", Day()), File.ReadAllText("C:\pos\order1_SQ.que"))
         Assert.Equal("261214,000105", File.ReadAllText("C:\Pos\SQLast.dat").Trim())
         Assert.Equal(106, BitConverter.ToInt32(File.ReadAllBytes("C:\Pos\NonSet.snc"), 20))
+    End Sub
+End Class
+
+Public Class OrderRulesTests
+    <Fact>
+    Public Sub FoliosConvertBothWaysInBase40()
+        Assert.Equal("002G", ConvertirBase10aBase40("103"))
+        Assert.Equal("000103", ConvertirBase40aBase10("002G"))
+        Assert.Equal("?HWW", ConvertirBase10aBase40("999999"))
+        Assert.Equal("999999", ConvertirBase40aBase10("?HWW"))
+        Assert.Equal("", ConvertirBase40aBase10("    "))
+        Assert.Equal("000040", ConvertirBase40aBase10("10"))
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticAssignWrapsPast999999AndForcesTheSncUpdate()
+        Drive()
+        Directory.CreateDirectory("C:\Pos")
+        WriteFile("C:\pos\order1.que", Day(folios:={"999998", "", "999999", "W000", ""}))
+        WriteSnc(500000)
+        InChild(Sub()
+                    Dim frm As FrmSetQue = SetQueW.My.MyProject.Forms.FrmSetQue
+                    frm.Show()
+                    frm.ChkLocal.Checked = True
+                    frm.BtnLeeOrd.PerformClick()
+                    frm.BtnAuto.PerformClick()
+                    WaitFor(Function() frm.BtnSave.Enabled)
+                    Assert.Equal(New Dictionary(Of Integer, String) From {{2, "999998"}, {5, "000001"}, {8, "999999"}, {11, "000003"}, {14, "000002"}}, OrderJobsTests.GridFolios(frm))
+                    frm.BtnSave.PerformClick()
+                End Sub)
+        Assert.Equal(4, BitConverter.ToInt32(File.ReadAllBytes("C:\Pos\NonSet.snc"), 20))
+        Assert.Equal(500000, BitConverter.ToInt32(File.ReadAllBytes("C:\pos\NonSet_SQ.snc"), 20))
+    End Sub
+End Class
+
+Public Class SncAndClosingTests
+    <Fact>
+    Public Sub ChangeSncFolioShowsAndWritesIt()
+        Drive()
+        Directory.CreateDirectory("C:\Pos")
+        WriteSnc(4321)
+        InChild(Sub()
+                    Dim frm As New FrmSetInv
+                    frm.Show()
+                    Assert.Equal("004321", frm.TxbFolNonSet.Text)
+                    frm.PerformEdit("abc")
+                    Assert.Equal("Folio Invalido!", Messages.Single())
+                    frm.TxbNewFolio.Text = "777"
+                    frm.Button1.PerformClick()
+                    Assert.Equal("000777", frm.TxbFolNonSet.Text)
+                    Assert.Equal(777, BitConverter.ToInt32(File.ReadAllBytes("C:\Pos\NonSet.snc"), 20))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModYyBatAddsTheRunAfterTheLastExitOnce()
+        Drive()
+        Directory.CreateDirectory("C:\Pos")
+        File.WriteAllLines("C:\Pos\yy.bat", {"@echo off", ":exit", "copy a b", ":exit", "cls"})
+        InChild(Sub()
+                    Dim frm As FrmSetQue = SetQueW.My.MyProject.Forms.FrmSetQue
+                    frm.Show()
+                    frm.BtnYY.PerformClick()
+                    frm.BtnYY.PerformClick()
+                    Assert.Equal({"Proceso SetQueW Agregada a las rutinas de cierre.", "Proceso ya en las rutinas de cierre!"}, Messages)
+                End Sub)
+        Assert.Equal({"@echo off", ":exit", "copy a b", ":exit", "SetQueW.exe %mo%%da%%yr%", "cls"}, File.ReadAllLines("C:\Pos\yy.bat"))
+        Assert.True(File.Exists("C:\Pos\SetQueW.exe"))
+    End Sub
+End Class
+
+Public Class CardexTests
+    <Fact>
+    Public Sub CardexListsRunsAndShowsTheChosenRunsCountersAndRecords()
+        Drive()
+        InChild(Sub()
+                    Create_db()
+                    folIni_i = "101" : folFin_i = "104" : fols_i = "5" : folSNC_i = "000100"
+                    folIni_f = "101" : folFin_f = "105" : fols_f = "5" : folSNC_f = "000106" : folMod = "2" : proceso = "A"
+                    recCardex.Clear()
+                    recCardex.AddRange({"00005,000000,000103,05,3030", "00011,2496000,000105,05,3031"})
+                    Save_db_recCardex(Save_db_SetQue("261214"))
+                    Dim frm As New FrmCardex
+                    frm.Show()
+                    Assert.Equal("261214", frm.Dgv.Rows(0).Cells("Venta").Value)
+                    frm.Dgv.Rows(0).Selected = True
+                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.Dgv, {New DataGridViewCellEventArgs(1, 0)})
+                    Assert.Equal("12/14/2026", frm.LblFechaVenta.Text)
+                    Assert.Equal({"000101", "000104", "5", "000100", "000101", "000105", "5", "000106", "2", "Proceso: Automatico"},
+                                 {frm.Lbl0.Text, frm.Lbl1.Text, frm.Lbl2.Text, frm.Lbl3.Text, frm.lbl4.Text, frm.lbl5.Text, frm.lbl6.Text, frm.lbl7.Text, frm.lbl8.Text, frm.Lbl9.Text})
+                    Assert.Equal({"00005", "00011"}, frm.Dgv2.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("reg").Value)))
+                    Assert.Equal("000105", frm.Dgv2.Rows(1).Cells("nuevo").Value)
+                End Sub)
     End Sub
 End Class
