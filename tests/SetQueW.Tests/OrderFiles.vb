@@ -77,3 +77,33 @@ Public Module OrderFiles
         File.WriteAllBytes("C:\Pos\NonSet.snc", bytes)
     End Sub
 End Module
+
+Public Module ZipFiles
+    ''' <summary>Runs Debian's 7za in folder; returns its listing or output.</summary>
+    Public Function SevenZa(folder As String, arguments As String) As String
+        Dim info As New Diagnostics.ProcessStartInfo("7za", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = folder}
+        Using run As Diagnostics.Process = Diagnostics.Process.Start(info)
+            Dim output As String = run.StandardOutput.ReadToEnd()
+            run.WaitForExit()
+            Return output
+        End Using
+    End Function
+
+    ''' <summary>The day's backup ZIP, C:\BDrive\ZBack\BKmmddyyyy.ZIP, holding Order1.que.</summary>
+    Public Function WriteDayZip(records() As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        WriteFile(Path.Combine(folder, "Order1.que"), records)
+        Dim zip As String = Path.GetFullPath("C:\BDrive\ZBack\BK12142026.ZIP")
+        SevenZa(folder, "a -tzip """ & zip & """ Order1.que")
+        Return zip
+    End Function
+
+    ''' <summary>Order1.que as stored in a ZIP or 7z archive.</summary>
+    Public Function ReadFromArchive(archive As String) As String()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        SevenZa(folder, "e -y """ & Path.GetFullPath(archive) & """ Order1.que")
+        Return File.ReadAllText(Path.Combine(folder, "Order1.que")).Split({vbCrLf}, StringSplitOptions.None)
+    End Function
+End Module

@@ -113,6 +113,7 @@ Public Class OrderJobsTests
                     ' The reload after saving reads the written file back.
                     Assert.Equal(New Dictionary(Of Integer, String) From {{2, "000101"}, {5, "000103"}, {8, "000102"}, {11, "000105"}, {14, "000104"}}, GridFolios(frm))
                     Assert.True(ChkRec1())
+                    Assert.Empty(Messages)
                 End Sub)
         Dim saved As Dictionary(Of Integer, String) = Folios("C:\pos\order1.que")
         Assert.Equal("002G", saved(5))

@@ -15,8 +15,8 @@ Public Module Ui
     Public Messages As New List(Of String)
     ''' <summary>Answers for the next message boxes; Yes when none is queued.</summary>
     Public Answers As New Queue(Of DialogResult)
-    ''' <summary>What is typed into the next input box.</summary>
-    Public InputText As String = String.Empty
+    ''' <summary>What is typed into the next input box; Nothing keeps what it proposes.</summary>
+    Public InputText As String
 
     Public ReadOnly Property InChildProcess As Boolean
         Get
@@ -111,11 +111,18 @@ Public Module Ui
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.Yes)
             ElseIf f.GetType() Is GetType(Form) AndAlso f.Modal Then
                 ' Visual Basic's InputBox: a plain form with one text box.
-                f.Controls.OfType(Of TextBox)().First().Text = InputText
+                If InputText IsNot Nothing Then f.Controls.OfType(Of TextBox)().First().Text = InputText
                 f.DialogResult = DialogResult.OK
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                ' A file dialog: accepts the name it proposes.
+                Descendants(f).OfType(Of Button)().First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
             End If
         Next
     End Sub
+
+    Private Function Descendants(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
 
     ''' <summary>
     ''' Pumps the UI until condition holds (a background worker's completion arrives this way).
