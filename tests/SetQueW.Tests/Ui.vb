@@ -72,6 +72,8 @@ Public Module Ui
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True,
             .WorkingDirectory = Directory.GetCurrentDirectory()}
         info.EnvironmentVariables(TestVariable) = caller.DeclaringType.FullName & "." & caller.Name
+        ' Mono keeps Registry.CurrentUser under ~/.mono/registry: each run gets its own.
+        info.EnvironmentVariables("HOME") = Directory.GetCurrentDirectory()
         Using child As Process = Process.Start(info)
             Dim errors = child.StandardError.ReadToEndAsync()
             Dim output As String = child.StandardOutput.ReadToEnd()
