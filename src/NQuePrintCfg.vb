@@ -142,17 +142,18 @@ Public Class NQuePrintCfg
 
         VarsSendToPrinter.Corte()
         ' A 42-column ruler; the next line puts each tens digit under columns 10, 20, 30 and 40.
-        Print("123456789012345678901234567890123456789012")
-        Print("         1         2         3         4  ")
+        VarsSendToPrinter.PrintEnter("123456789012345678901234567890123456789012")
+        VarsSendToPrinter.PrintEnter("         1         2         3         4  ")
         VarsSendToPrinter.Izquierda()
-        Print("IZQUIERDA")
+        VarsSendToPrinter.PrintEnter("IZQUIERDA")
         VarsSendToPrinter.Centro()
-        Print("CENTRO")
+        VarsSendToPrinter.PrintEnter("CENTRO")
         VarsSendToPrinter.Derecha()
-        Print("DERECHA")
+        VarsSendToPrinter.PrintEnter("DERECHA")
         VarsSendToPrinter.Centro()
-        Print("CENTRO")
+        VarsSendToPrinter.PrintEnter("CENTRO")
         VarsSendToPrinter.Corte()
+        VarsSendToPrinter.Closeport()
     End Sub
 
     Private Sub groupBox2_Enter(sender As Object, e As EventArgs)

@@ -142,6 +142,11 @@ Public Module Ui
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A control that its form keeps private, by name.</summary>
+    Public Function Find(owner As Control, name As String) As Control
+        Return owner.Controls.Find(name, True).First()
+    End Function
+
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().LastOrDefault()
     End Function
