@@ -219,7 +219,7 @@ Public Class CatPOSB
             Me.DgvPosB.AdvancedCellBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             Me.DgvPosB.AdvancedCellBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
             Me.DgvPosB.RowTemplate.ReadOnly = True
-            Me.DgvPosB.RowTemplate.Height = 15
+            Me.DgvPosB.RowTemplate.Height = Me.DgvPosB.Font.Height + 3
             Me.DgvPosB.RowTemplate.Resizable = DataGridViewTriState.False
             Me.DgvPosB.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             Me.DgvPosB.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing

@@ -130,7 +130,7 @@ Public Class FrmCardex
             grid.AdvancedCellBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             grid.AdvancedCellBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
             grid.RowTemplate.ReadOnly = True
-            grid.RowTemplate.Height = 15
+            grid.RowTemplate.Height = grid.Font.Height + 3
             grid.RowTemplate.Resizable = DataGridViewTriState.False
             grid.RowsDefaultCellStyle.Alignment = MiddleRight
             grid.ColumnHeadersDefaultCellStyle.Alignment = MiddleCenter

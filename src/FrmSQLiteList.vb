@@ -126,7 +126,7 @@ Public Class FrmSQLiteList
             dgv.AdvancedCellBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             dgv.AdvancedCellBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
             dgv.RowTemplate.ReadOnly = True
-            dgv.RowTemplate.Height = 15
+            dgv.RowTemplate.Height = dgv.Font.Height + 3
             dgv.RowTemplate.Resizable = DataGridViewTriState.[False]
             dgv.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing

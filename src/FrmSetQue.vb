@@ -489,7 +489,7 @@ Termina:
             dgv1.AdvancedCellBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
 
             dgv1.RowTemplate.ReadOnly = False
-            dgv1.RowTemplate.Height = 15
+            dgv1.RowTemplate.Height = dgv1.Font.Height + 3
             dgv1.RowTemplate.Resizable = DataGridViewTriState.False
 
             dgv1.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft

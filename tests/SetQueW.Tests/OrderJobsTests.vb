@@ -32,6 +32,8 @@ Public Class OrderJobsTests
                     Dim frm As FrmSetQue = MainWindowWithDay()
                     Assert.Equal({"", "000101", "000102", "000104", "2496000"}, frm.DGVOrders.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("Folio").Value)))
                     Dim blank As DataGridViewRow = frm.DGVOrders.Rows(0)
+                    ' Mono draws a cell's text only where the row holds a whole line of it.
+                    Assert.True(blank.Height >= frm.DGVOrders.Font.Height + 3)
                     Assert.Equal(Color.Yellow, blank.Cells(0).Style.BackColor)
                     Assert.Equal({"0005", "05", "1310", "14", "JUAN", "101"}, {blank.Cells("Rec").Value, blank.Cells("Terminal").Value, blank.Cells("Hora").Value, blank.Cells("Dia").Value.ToString(), blank.Cells("Mesero").Value, CDec(blank.Cells("Total").Value).ToString("0")})
                     Assert.Equal("5", frm.TxbOrdersTotal.Text)
