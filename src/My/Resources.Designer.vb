@@ -1,7 +1,7 @@
 Namespace My.Resources
 
     ''' <summary>
-    ''' The project's own resources (My Project\Resources.resx); GetResources writes each entry to a file.
+    ''' The project's own resources (My\Resources.resx); GetResources writes each entry to a file.
     ''' </summary>
     <Global.Microsoft.VisualBasic.HideModuleName()> _
     Friend Module Resources

@@ -6,7 +6,7 @@ Public Class OrderJobsTests
     ''' The program's main form (its default instance, as My.Application starts it), with the day's
     ''' file read through "Lee Order1.que".
     ''' </summary>
-    Private Shared Function MainWindowWithDay() As FrmSetQue
+    Friend Shared Function MainWindowWithDay() As FrmSetQue
         Dim frm As FrmSetQue = SetQueW.My.MyProject.Forms.FrmSetQue
         frm.Show()
         frm.ChkLocal.Checked = True
@@ -45,7 +45,7 @@ Public Class OrderJobsTests
     End Sub
 
     <Fact>
-    Public Sub FileWithPointerGapAsksBeforeListing()
+    Public Sub DamagedOrRenumberedFileAsksBeforeListing()
         Drive()
         Directory.CreateDirectory("C:\Pos")
         WriteFile("C:\pos\order1.que", Day(skipPointer:=6))
@@ -57,6 +57,14 @@ Public Class OrderJobsTests
                     Assert.Null(frm.DGVOrders.DataSource)
                     Assert.False(CheckOrderPointersLines(New List(Of String)(Day(skipPointer:=3).Select(Function(r) r.TrimEnd(vbCr, vbLf)))))
                     Assert.Equal({"3"}, ListOrderChkError)
+                    ' A file already renumbered: record 1, character 5, is ".".
+                    Dim renumbered() As String = Day()
+                    renumbered(0) = renumbered(0).Remove(4, 1).Insert(4, ".")
+                    WriteFile("C:\pos\order1.que", renumbered)
+                    Answers.Enqueue(DialogResult.No)
+                    frm.BtnLeeOrd.PerformClick()
+                    Assert.StartsWith("Folios de archivo previamente modificados!!", Messages.Last())
+                    Assert.Null(frm.DGVOrders.DataSource)
                 End Sub)
     End Sub
 
@@ -145,10 +153,7 @@ Public Class OrderRulesTests
         WriteFile("C:\pos\order1.que", Day(folios:={"999998", "", "999999", "W000", ""}))
         WriteSnc(500000)
         InChild(Sub()
-                    Dim frm As FrmSetQue = SetQueW.My.MyProject.Forms.FrmSetQue
-                    frm.Show()
-                    frm.ChkLocal.Checked = True
-                    frm.BtnLeeOrd.PerformClick()
+                    Dim frm As FrmSetQue = OrderJobsTests.MainWindowWithDay()
                     frm.BtnAuto.PerformClick()
                     WaitFor(Function() frm.BtnSave.Enabled)
                     Assert.Equal(New Dictionary(Of Integer, String) From {{2, "999998"}, {5, "000001"}, {8, "999999"}, {11, "000003"}, {14, "000002"}}, OrderJobsTests.GridFolios(frm))
