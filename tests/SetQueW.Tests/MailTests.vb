@@ -102,9 +102,7 @@ Public Class MailTests
                     mEmailServer = "127.0.0.1" : mEmailPort = port.ToString() : mEmailSSL = "False" : mEmailAccount = "caja@restaurante.example"
                     mEmailSendTo = "gerente@restaurante.example"
                     Save_regs_email()
-                    Dim frm As FrmSetQue = OrderJobsTests.MainWindowWithDay()
-                    frm.BtnAuto.PerformClick()
-                    WaitFor(Function() frm.BtnSave.Enabled)
+                    Dim frm As FrmSetQue = OrderJobsTests.MainWindowAutoAssigned()
                     frm.BtnSave.PerformClick()
                 End Sub
     End Function

@@ -14,6 +14,14 @@ Public Class OrderJobsTests
         Return frm
     End Function
 
+    ''' <summary>The main window with the day read and "Asignar Folios Automaticamente" done.</summary>
+    Friend Shared Function MainWindowAutoAssigned() As FrmSetQue
+        Dim frm As FrmSetQue = MainWindowWithDay()
+        frm.BtnAuto.PerformClick()
+        WaitFor(Function() frm.BtnSave.Enabled)
+        Return frm
+    End Function
+
     Friend Shared Function GridFolios(frm As FrmSetQue) As Dictionary(Of Integer, String)
         Return frm.DGVOrders.Rows.Cast(Of DataGridViewRow).ToDictionary(Function(r) CInt(r.Cells("Rec").Value), Function(r) CStr(r.Cells("Folio").Value))
     End Function
@@ -103,9 +111,7 @@ Public Class OrderJobsTests
     Public Sub AutomaticAssignGivesDamagedAndBlankTheFoliosAfterTheUnbrokenRun()
         PrepareDay()
         InChild(Sub()
-                    Dim frm As FrmSetQue = MainWindowWithDay()
-                    frm.BtnAuto.PerformClick()
-                    WaitFor(Function() frm.BtnSave.Enabled)
+                    Dim frm As FrmSetQue = MainWindowAutoAssigned()
                     Assert.Equal(New Dictionary(Of Integer, String) From {{2, "000101"}, {5, "000103"}, {8, "000102"}, {11, "000105"}, {14, "000104"}}, GridFolios(frm))
                     Assert.Equal("002G", listOrderQ(5).Substring(94, 4))
                     Assert.Equal("105", frm.TxbLastFol.Text)
@@ -116,9 +122,7 @@ Public Class OrderJobsTests
     Public Sub SaveWritesTheFileInItsRecordFormatAndLogsTheRun()
         PrepareDay()
         InChild(Sub()
-                    Dim frm As FrmSetQue = MainWindowWithDay()
-                    frm.BtnAuto.PerformClick()
-                    WaitFor(Function() frm.BtnSave.Enabled)
+                    Dim frm As FrmSetQue = MainWindowAutoAssigned()
                     frm.BtnSave.PerformClick()
                     ' The reload after saving reads the written file back.
                     Assert.Equal(New Dictionary(Of Integer, String) From {{2, "000101"}, {5, "000103"}, {8, "000102"}, {11, "000105"}, {14, "000104"}}, GridFolios(frm))
@@ -153,9 +157,7 @@ Public Class OrderRulesTests
         WriteFile("C:\pos\order1.que", Day(folios:={"999998", "", "999999", "W000", ""}))
         WriteSnc(500000)
         InChild(Sub()
-                    Dim frm As FrmSetQue = OrderJobsTests.MainWindowWithDay()
-                    frm.BtnAuto.PerformClick()
-                    WaitFor(Function() frm.BtnSave.Enabled)
+                    Dim frm As FrmSetQue = OrderJobsTests.MainWindowAutoAssigned()
                     Assert.Equal(New Dictionary(Of Integer, String) From {{2, "999998"}, {5, "000001"}, {8, "999999"}, {11, "000003"}, {14, "000002"}}, OrderJobsTests.GridFolios(frm))
                     frm.BtnSave.PerformClick()
                 End Sub)
