@@ -43,6 +43,7 @@ Public Class SmtpStandIn
     Public Function Mail() As String
         Threading.Thread.Sleep(500)
         server.Kill()
+        server.WaitForExit()
         Return printed.Result
     End Function
 
