@@ -167,8 +167,8 @@ Public Class CatPOSB
         Dim arrSel() As DataRow
         Dim Filtro As String
 
-        ' Any later failure is swallowed and an empty table is shown. That covers a bad filter
-        ' expression and a grid not bound to a DataTable, where dtSel is Nothing.
+        ' Any later failure is shown in a message and an empty table is shown. That covers a bad
+        ' filter expression and a grid not bound to a DataTable, where dtSel is Nothing.
         dtSel = TryCast(DgvPosB.DataSource, DataTable)
         Try
             dtRes1 = New DataTable
@@ -184,6 +184,7 @@ Public Class CatPOSB
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         DgvPosB.DataSource = Nothing
         FormatoDataGridView(False, True)
@@ -368,6 +369,8 @@ Public Class CatPOSB
             Catch ex As Exception
             End Try
         Catch ex As Exception
+            ' The grid is emptied, so the table shown before does not pass for the chosen file.
+            DgvPosB.DataSource = Nothing
         End Try
         strPOSBFile = strTemp
         POSRArray = arrTemp
@@ -490,7 +493,8 @@ Public Class CatPOSB
             conn.Open()
 
             Dim adapter4 As New Odbc.OdbcDataAdapter(sqlSKUs, conn)
-            ' Fill adds rows to whatever dtSKUdb already holds.
+            ' Fill adds rows to whatever dtSKUdb already holds, so it is emptied first.
+            dtSKUdb.Clear()
             adapter4.Fill(dtSKUdb)
             conn.Close()
             fillDatatable(dtSKUdb)

@@ -58,7 +58,13 @@ Public Class SelvinixCryptography
                 ' decypt data
                 Dim csD As New CryptoStream(msD, decryptor, CryptoStreamMode.Read)
                 Dim data2(enBytes.Length) As Byte
-                Dim outD As Integer = csD.Read(data2, 0, data2.Length)
+                ' A read may return part of the data, so it goes on until nothing is left.
+                Dim outD As Integer = 0
+                Dim readD As Integer
+                Do
+                    readD = csD.Read(data2, outD, data2.Length - outD)
+                    outD += readD
+                Loop While readD > 0
                 msD.Close()
                 csD.Close()
                 r = enc.GetString(data2, 0, outD)

@@ -194,6 +194,9 @@ Public Class FrmCardex
 
                     bolAlr = False
                 Catch ex As Exception
+                    ' A failed load lowers the flag too, so later clicks still load their run.
+                    connection.Close()
+                    bolAlr = False
                 End Try
             End If
         End If

@@ -10,6 +10,8 @@ Public Class FrmEmailSetup
         cboSSL.Text = mEmailSSL
         ChkSendEmail.Checked = CBool(mSendEmail)
         ChkAddBd.Checked = CBool(mSendDb)
+        ' Checked False raises no change event, so the box beside it is set here as well.
+        ChkSendEmail_CheckedChanged(ChkSendEmail, EventArgs.Empty)
         ' An empty saved list splits to a single "" entry; removing it leaves the list empty
         ' instead of showing a blank recipient.
         mLstEmailSendTo = mEmailSendTo.ToString.Split(",").ToList
@@ -41,7 +43,7 @@ Public Class FrmEmailSetup
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If Not LstBoxEmail.Items.Contains(TxbAddEmail.Text) Then
+        If TxbAddEmail.Text.Trim <> "" AndAlso Not LstBoxEmail.Items.Contains(TxbAddEmail.Text) Then
             LstBoxEmail.Items.Add(TxbAddEmail.Text)
             TxbAddEmail.Text = String.Empty
         End If

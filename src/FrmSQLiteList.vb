@@ -98,7 +98,8 @@ Public Class FrmSQLiteList
 
                 bolAlr = False
             Catch ex As Exception
-
+                ' A failed load lowers the flag too, so later clicks still load their order.
+                bolAlr = False
             End Try
         End If
     End Sub
@@ -201,7 +202,8 @@ Public Class FrmSQLiteList
             ' the file of the first matching row only.
             SqLiteCmd.Parameters.AddWithValue("@date", stDate & "%")
 
-            Dim fileData = DirectCast(SqLiteCmd.ExecuteScalar(), Byte())
+            ' A NULL file comes back as DBNull, which TryCast turns into Nothing.
+            Dim fileData = TryCast(SqLiteCmd.ExecuteScalar(), Byte())
             Try
 
                 If fileData IsNot Nothing Then
@@ -218,6 +220,8 @@ Public Class FrmSQLiteList
             End Try
 
 
+            ' An Order1.que left from an earlier order is removed, so only this order's file loads.
+            File.Delete(StrTmpDir & "\Order1.que")
             ExtractAllFrom7z(StrTmpDir & "\Order" & ordDate & ".7z", StrTmpDir)
             If File.Exists(StrTmpDir & "\Order1.que") Then
 

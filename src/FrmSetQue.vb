@@ -209,6 +209,7 @@ Public Class FrmSetQue
                             CargaOrderQuePosB = False
                             Save_db_log(proceso, "Folios de archivo previamente modificados!! ")
                             Me.Close()
+                            GoTo Termina
                         End If
                         Select Case MessageBox.Show("Folios de archivo previamente modificados!!" & vbCrLf & vbCrLf & mStrOrderChkError & vbCrLf & vbCrLf & "Desea Continuar??", "Archivo Modificado!", MessageBoxButtons.YesNo)
                             Case DialogResult.No
@@ -590,7 +591,7 @@ Termina:
             If IsNumeric(TxbLastFol.Text) = True Then
 
                 For Each row As DataRow In dtResult.Rows
-                    If row("Folio").ToString <> "" Then
+                    If row("Folio").ToString <> "" AndAlso IsNumeric(row("Folio")) Then
                         If CDbl(row("Folio").ToString) = 0 Then
                         Else
                             If CDbl(row("Folio").ToString) > 999999 Then
@@ -674,11 +675,11 @@ Termina:
                         Try
                             If row("Folio").ToString = "" Then
 
-                                ' A number already used in the file moves the candidate forward by
-                                ' one.
-                                If lstFoliosOrder.Contains(strLastFolio) = True Then
+                                ' Numbers already used in the file move the candidate forward. The
+                                ' list holds six-digit folios.
+                                Do While lstFoliosOrder.Contains(strLastFolio.PadLeft(6, "0"))
                                     strLastFolio += 1
-                                End If
+                                Loop
                                 Dim strNewF As String = ConvertirBase10aBase40(strLastFolio).ToString.PadLeft(4, " ")
                                 listOrderQ(row("ExtRec") & row("Rec")) = listOrderQ(row("ExtRec") & row("Rec")).Remove(94, 4).Insert(94, strNewF)
                                 OldlastFlx = strLastFolio.PadLeft(6, "0")
@@ -696,10 +697,6 @@ Termina:
                                 ' later row from reusing this number.
                                 lstFolios.Add(OldlastFlx)
                                 lstFoliosOrder.Add(OldlastFlx)
-
-                                SaveFolCdx(row("Pointer"), "", row("Folio"), row("Terminal"))
-
-                                folMod += 1
 
                             End If
                         Catch ex As Exception
@@ -1050,10 +1047,10 @@ Termina:
                     foliox = rowAux.Cells(8).Value.ToString
                     fNum = rowAux.Cells(6).Value
 
-                    ' Folios from 1 to 999998 count as valid. 999999 and above count as damaged
-                    ' here, while the automatic pass accepts 999999.
+                    ' Folios from 1 to 999999 count as valid, as in the automatic pass; above
+                    ' that they count as damaged.
                     If num >= 1 Then
-                        If num < 999999 Then
+                        If num <= 999999 Then
                             lstFolAux.Add(num)
                         Else
                             lstFolDañado.Add(num)
@@ -1279,6 +1276,9 @@ Termina:
                 bolErr = True
             End If
 
+            ' The grid shows dtResult until the completed handler binds it again, so this thread
+            ' changes a copy.
+            dtResult = dtResult.Copy()
             For Each row As DataRow In dtResult.Rows
                 Dim num0 As Integer = row("Pointer")
                 Dim strFolio As String = row("Folio").ToString.PadLeft(6, "0")
@@ -1431,6 +1431,8 @@ Termina:
                                 File.Copy(versionp, "C:\Pos\" & Path.GetFileName(versionp).ToString, True)
                             Catch ex As Exception
                             End Try
+                            File.WriteAllLines(yyf, lstFol1.ToArray, System.Text.Encoding.GetEncoding(850))
+                            MsgBox("Proceso SetQueW Agregada a las rutinas de cierre.")
                             Exit For
                         Else
                             If lstFol1(ctr).ToString.ToLower.StartsWith("setquew") Then
@@ -1439,8 +1441,6 @@ Termina:
                             End If
                         End If
                     Next
-                    File.WriteAllLines(yyf, lstFol1.ToArray, System.Text.Encoding.GetEncoding(850))
-                    MsgBox("Proceso SetQueW Agregada a las rutinas de cierre.")
                 End If
             End If
         Catch ex As Exception

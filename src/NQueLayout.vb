@@ -130,7 +130,7 @@ Public Class NQueLayout
                             + "	          05   1         Open" + vbNewLine _
                             + "	       06-10   5  OPEN or CLOSE  Field         " + vbNewLine _
                             + "	       11-21  11  File name                  ORDER   QUE" + vbNewLine _
-                            + "	       22-20   9         Open" + vbNewLine _
+                            + "	       22-30   9         Open" + vbNewLine _
                             + "	       31-36   6  Time of START              HHMMSS" + vbNewLine _
                             + "	       37-40   4         Open" + vbNewLine _
                             + "	       41-46   6  Date of START              MMDDYY " + vbNewLine _
@@ -157,8 +157,9 @@ Public Class NQueLayout
         ' Places the caret at the first character with nothing selected, so the text opens at the
         ' top without highlighting.
         TextBox1.Select(0, 0)
-        ' Asks for initial focus on Button1 rather than on the text box, which has TabIndex 0.
-        Button1.Focus()
+        ' Initial focus goes to Button1 rather than to the text box, which has TabIndex 0. Focus()
+        ' is ignored before the form is shown, so the active control is set instead.
+        Me.ActiveControl = Button1
     End Sub
 
     ''' <summary>

@@ -114,8 +114,8 @@ Module VarsSendToPrinter
     '#################################################################################################
     Public Sub ImprimeNota(ByVal strRegCta As String)
         Dim strQuery As String = String.Empty
-        Dim dtTransProd As New DataTable
-        Dim dtTransProp As New DataTable
+        Dim dtTransProd As DataTable = dtOrderTransactions.Clone()
+        Dim dtTransProp As DataTable = dtOrderTransactions.Clone()
         Dim dtTicket As New DataTable
         Dim dr As DataRow = Nothing
         Dim objSuma As Object
@@ -150,10 +150,11 @@ Module VarsSendToPrinter
             End If
 
             Select Case strTipo
-                Case "2"
+                Case Is <> "3"
                     ' PLUs starting with 9 are read separately below as deduction and tip lines;
                     ' everything else is a product line. Single quotes are doubled so strRegCta
-                    ' cannot break the DataTable filter expression.
+                    ' cannot break the DataTable filter expression. Every type but 3, or a
+                    ' terminal not found, takes this filter.
                     strQuery = "LastTransPointer = '" & Replace(strRegCta, "'", "''") & "' AND Plu NOT like '9%' AND St = '1' AND Void not like 'V' "
                 Case "3"
                     strQuery = "LastTransPointer = '" & Replace(strRegCta, "'", "''") & "' AND Plu NOT like '9%' AND Void not like 'V' "
@@ -400,9 +401,9 @@ Module VarsSendToPrinter
                     strDesc1 = Row("ModDesc")
                 End If
                 If Row("Open") = "m" Then
-                    ' The first 24 characters plus the 4-space indent fill exactly the
+                    ' At most the first 24 characters plus the 4-space indent fill the
                     ' 28-character description column.
-                    strDesc1 = strDesc1.Substring(0, 24)
+                    strDesc1 = Left(strDesc1, 24)
                     strDesc1 = "    " + strDesc1
                     strQty1 = ""
                 End If
@@ -664,11 +665,11 @@ Module VarsSendToPrinter
             Lineas(3)
             Corte()
 
-            ' On LAN this is the point where the whole receipt is actually sent. Any exception
-            ' earlier in the method skips it, because the Catch is empty.
+            ' On LAN this is the point where the whole receipt is actually sent. An exception
+            ' earlier in the method skips it; the Catch closes a serial or parallel port.
             Closeport()
         Catch ex As Exception
-
+            If Not bolNet Then Closeport()
         End Try
 
     End Sub

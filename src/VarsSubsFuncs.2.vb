@@ -69,6 +69,7 @@ Partial Module VarsSubsFuncs
                         If drow.Item("TransferSt").ToString <> " " Then
                             ' is transferred order
                             drow.Item("TransferOrder") = GetOrdDat(strRecLine, 85, 6) ' 6 pos, 000000085
+                            drow.Item("Cashier") = ""
                             drow.Item("Folio10") = GetOrdDat(strRecLine, 95, 4) ' 4 pos, 000000095
                         Else
                             drow.Item("TransferOrder") = ""

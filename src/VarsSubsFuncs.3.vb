@@ -360,8 +360,9 @@ Partial Module VarsSubsFuncs
         If Not bolBKFile Then
             If System.IO.File.Exists(strSvr & "pos\pos-r") Then
                 Try
-                    ' Copy failures are ignored, so an older POS-B left in the temp folder may be
-                    ' read instead.
+                    ' The earlier copy is deleted first, so after a failed copy no older POS-B is
+                    ' read in its place.
+                    File.Delete(mStrTmpDir & "\POS-B")
                     File.Copy(strSvr & "pos\pos-r", mStrTmpDir & "\POS-B", True)
                 Catch ex As Exception
 
@@ -374,6 +375,7 @@ Partial Module VarsSubsFuncs
             Else
 
                 Try
+                    File.Delete(mStrTmpDir & "\POS-B")
                     File.Copy(strSvr & "pos\pos-b", mStrTmpDir & "\POS-B", True)
                 Catch ex As Exception
 
@@ -425,10 +427,11 @@ Partial Module VarsSubsFuncs
         Dim numRecs As Integer = 0
         Dim sLin As String
         Try
-            ' Set before the existence check, so a missing file leaves it True while bolReadPOSB
-            ' keeps its previous value.
+            ' Set before the existence check, so a missing file leaves it True and bolReadPOSB
+            ' False.
             mBolNoPos = True
             If Not System.IO.File.Exists(filepath) Then
+                bolReadPOSB = False
                 Exit Sub
             End If
             mBolNoPos = False
@@ -448,7 +451,8 @@ Partial Module VarsSubsFuncs
             ReDim POSRArray((Len(fileContents) - 1) \ recChars)
 
             For i = 1 To Len(fileContents) Step recChars
-                sLin = fileContents.Substring(i - 1, recChars)
+                ' Mid keeps a partly written last record short instead of failing the file.
+                sLin = Mid(fileContents, i, recChars)
                 POSRArray(numRecs) = sLin
                 numRecs += 1
             Next

@@ -111,7 +111,7 @@ Partial Module VarsSubsFuncs
             dtrP("IP") = HexToStr(LeerPOStringHex(strP, 119, 24))
             dtrP("Line1") = HexToStr(LeerPOStringHex(strP, 23, 24))
             dtrP("Line2") = HexToStr(LeerPOStringHex(strP, 47, 24))
-            dtrP("Line3") = HexToStr(LeerPOStringHex(strP, 70, 24))
+            dtrP("Line3") = HexToStr(LeerPOStringHex(strP, 71, 24))
             dtrP("Line4") = HexToStr(LeerPOStringHex(strP, 95, 24))
             dtPOSBLAN.Rows.Add(dtrP)
 
@@ -527,16 +527,14 @@ ByVal Data() As Byte)
                 Dim swIn As StreamWriter = prProceso.StandardInput
                 Dim srOut As StreamReader = prProceso.StandardOutput
                 Dim srErr As StreamReader = prProceso.StandardError
+                Dim errRead As Task(Of String) = srErr.ReadToEndAsync()
 
                 Do Until srOut.EndOfStream
                     Dim line As String = srOut.ReadLine()
                     strConsole = strConsole & line & vbCrLf
                 Loop
 
-                Do Until srErr.EndOfStream
-                    Dim line As String = srErr.ReadLine()
-                    strConsoleErr = strConsoleErr & line & vbCrLf
-                Loop
+                strConsoleErr = errRead.Result
 
                 swIn.Close()
                 prProceso.WaitForExit()
@@ -604,14 +602,13 @@ ByVal Data() As Byte)
             Dim swIn As StreamWriter = prProceso.StandardInput
             Dim srOut As StreamReader = prProceso.StandardOutput
             Dim srErr As StreamReader = prProceso.StandardError
+            ' Standard error is read alongside, so a full error pipe cannot stall the archiver.
+            Dim errRead As Task(Of String) = srErr.ReadToEndAsync()
             Do Until srOut.EndOfStream
                 Dim line As String = srOut.ReadLine()
                 mStr7zMsg = mStr7zMsg & line & vbCrLf
             Loop
-            Do Until srErr.EndOfStream
-                Dim line As String = srErr.ReadLine()
-                mStr7zMsgError = mStr7zMsgError & line & vbCrLf
-            Loop
+            mStr7zMsgError = errRead.Result
             swIn.Close()
             prProceso.WaitForExit()
             mExitCode = prProceso.ExitCode
@@ -654,14 +651,13 @@ ByVal Data() As Byte)
             Dim swIn As StreamWriter = prProceso.StandardInput
             Dim srOut As StreamReader = prProceso.StandardOutput
             Dim srErr As StreamReader = prProceso.StandardError
+            ' Standard error is read alongside, so a full error pipe cannot stall the archiver.
+            Dim errRead As Task(Of String) = srErr.ReadToEndAsync()
             Do Until srOut.EndOfStream
                 Dim line As String = srOut.ReadLine()
                 mStr7zMsg = mStr7zMsg & line & vbCrLf
             Loop
-            Do Until srErr.EndOfStream
-                Dim line As String = srErr.ReadLine()
-                mStr7zMsgError = mStr7zMsgError & line & vbCrLf
-            Loop
+            mStr7zMsgError = errRead.Result
             swIn.Close()
             prProceso.WaitForExit()
             mExitCode = prProceso.ExitCode

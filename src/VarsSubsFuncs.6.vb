@@ -40,6 +40,8 @@ Partial Module VarsSubsFuncs
             Dim cmdWriterStandardInput As StreamWriter = ProcStartInfo.StandardInput
             Dim cmdReader As StreamReader = ProcStartInfo.StandardOutput
             Dim cmdReaderErr As StreamReader = ProcStartInfo.StandardError
+            ' Standard error is read alongside, so a full error pipe cannot stall the archiver.
+            Dim errRead As Task(Of String) = cmdReaderErr.ReadToEndAsync()
 
             ' Both redirected streams are read to their end before WaitForExit, so the captured
             ' text is complete when the exit code is taken.
@@ -47,10 +49,7 @@ Partial Module VarsSubsFuncs
                 Dim line As String = cmdReader.ReadLine()
                 mStr7zMsg &= line & vbCrLf
             End While
-            While Not cmdReaderErr.EndOfStream
-                Dim line As String = cmdReaderErr.ReadLine()
-                mStr7zMsgError &= line & vbCrLf
-            End While
+            mStr7zMsgError = errRead.Result
             cmdWriterStandardInput.Close()
             ProcStartInfo.WaitForExit()
             mExitCode = ProcStartInfo.ExitCode
@@ -100,15 +99,13 @@ Partial Module VarsSubsFuncs
             Dim cmdWriterStandardInput As StreamWriter = ProcStartInfo.StandardInput
             Dim cmdReader As StreamReader = ProcStartInfo.StandardOutput
             Dim cmdReaderErr As StreamReader = ProcStartInfo.StandardError
+            Dim errRead As Task(Of String) = cmdReaderErr.ReadToEndAsync()
 
             While Not cmdReader.EndOfStream
                 Dim line As String = cmdReader.ReadLine()
                 mStr7zMsg &= line & vbCrLf
             End While
-            While Not cmdReaderErr.EndOfStream
-                Dim line As String = cmdReaderErr.ReadLine()
-                mStr7zMsgError &= line & vbCrLf
-            End While
+            mStr7zMsgError = errRead.Result
             cmdWriterStandardInput.Close()
             ProcStartInfo.WaitForExit()
             mExitCode = ProcStartInfo.ExitCode
@@ -345,8 +342,8 @@ Partial Module VarsSubsFuncs
             Dim dt As New DataTable
 
             While Not reader.EndOfData
-                fields = reader.ReadFields()
                 Try
+                    fields = reader.ReadFields()
                     ' With a header, the first line only names the columns and is not added as
                     ' data. Without one, the columns are named Column_1, Column_2 and so on, and
                     ' the first line is also a data row.
@@ -403,7 +400,7 @@ Partial Module VarsSubsFuncs
                 fullString = New StringBuilder()
 
                 For Each dc As DataColumn In table.Columns
-                    If dc.ToString.Contains(sepChar) Then
+                    If dr(dc.ColumnName).ToString.Contains(sepChar) Then
                         fullString.Append(sepString).Append("""").Append(dr(dc.ColumnName)).Append("""")
                     Else
                         fullString.Append(sepString).Append(dr(dc.ColumnName))

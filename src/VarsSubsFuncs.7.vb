@@ -78,7 +78,7 @@ Partial Module VarsSubsFuncs
         Try
             If Not IsRunAsAdmin() Then
                 Dim startInfo As ProcessStartInfo = _
-                    New ProcessStartInfo With {.UseShellExecute = False, _
+                    New ProcessStartInfo With {.UseShellExecute = True, _
                                                .WorkingDirectory = Environment.CurrentDirectory, _
                                                .FileName = "C:\Windows\regedit.exe", _
                                                .Arguments = "/s /e """ & sFilename & """ """ & sKey & """", _
@@ -89,15 +89,15 @@ Partial Module VarsSubsFuncs
                 Catch ex As Exception
                     MsgBox("RegEx PsInfo - " & ex.Message)
                 End Try
+            Else
+                Try
+                    ' Runs only for an administrator; otherwise the elevated start above exports.
+                    ' With Wait False it returns before the export file is written.
+                    Shell("regedit.exe /s /e """ & sFilename & """ """ & sKey & """", AppWinStyle.Hide, False, -1)
+                Catch ex As Exception
+                    MsgBox("RegEx Shell - " & ex.Message)
+                End Try
             End If
-
-            Try
-                ' Runs whether or not the process is an administrator. With Wait False it returns
-                ' before the export file is written.
-                Shell("regedit.exe /s /e """ & sFilename & """ """ & sKey & """", AppWinStyle.Hide, False, -1)
-            Catch ex As Exception
-                MsgBox("RegEx Shell - " & ex.Message)
-            End Try
         Catch e As Exception
 
         End Try
@@ -252,6 +252,7 @@ Partial Module VarsSubsFuncs
             regDat.SetValue("mSendDb", mSendDb)
             ' Storing the current version keeps the next read from resetting to defaults.
             regDat.SetValue("mRegVer", regVer)
+            regDat.Close()
         Catch ex As Exception
             MsgBox("Error Saving Registry", MsgBoxStyle.Exclamation)
         End Try

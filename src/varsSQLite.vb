@@ -101,10 +101,10 @@ Module varsSQLite
     End Sub
 
     ''' <summary>
-    ''' Reads the module fields set beforehand. On any error it returns the id from the previous
-    ''' successful call, or 0 if there was none.
+    ''' Reads the module fields set beforehand. On any error it returns 0.
     ''' </summary>
     Public Function Save_db_SetQue(ordDate As String) As Integer
+        idOrderDate = 0
         Try
 
             Dim connString As String = connectionString
@@ -165,8 +165,8 @@ Module varsSQLite
                 connection.Open()
 
                 ' All rows share one transaction. If any insert throws, nothing is committed and
-                ' the error is swallowed, so either every row is saved or none is. An empty list
-                ' commits no rows.
+                ' the error goes to the log, so either every row is saved or none is. An empty
+                ' list commits no rows.
                 Using tx = connection.BeginTransaction()
                     For Each cx_row In recCardex
                         Dim reg As String
@@ -227,6 +227,7 @@ Module varsSQLite
 
             End Using
         Catch ex As Exception
+            Save_db_log(proceso, "Cardex no grabado: " & ex.Message)
         End Try
     End Sub
 

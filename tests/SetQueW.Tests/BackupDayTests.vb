@@ -91,11 +91,22 @@ Public Class BackupDayTests
                     myr = "26" : mmo = "12" : mda = "14"
                     bkOrder7zFile = File.ReadAllBytes(Path.Combine(folder, "day.7z"))
                     Save_db_orderBk()
+                    ' A second day, a second later, whose file is missing: stored as NULL.
+                    Threading.Thread.Sleep(1100)
+                    mda = "15"
+                    bkOrder7zFile = Nothing
+                    Save_db_orderBk()
                     Dim frm As New FrmSQLiteList
                     frm.Show()
-                    Assert.Equal("1", frm.LblCount.Text)
-                    frm.dgv.Rows(0).Selected = True
-                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgv, {New DataGridViewCellEventArgs(1, 0)})
+                    Assert.Equal("2", frm.LblCount.Text)
+                    Dim click = Sub(row As Integer)
+                                    frm.dgv.Rows(row).Selected = True
+                                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgv, {New DataGridViewCellEventArgs(1, row)})
+                                End Sub
+                    click(0)
+                    click(1)
+                    Assert.Equal("", frm.TxbOrder.Text)
+                    click(0)
                     Assert.Equal("12/14/2026", frm.LblFechaVenta.Text)
                     Assert.Equal("Total Cerrado:       510.00", frm.LblOrdTotalCerrado.Text)
                     Assert.Equal("ORDER   QUE", frm.LblFileName.Text)
@@ -103,7 +114,7 @@ Public Class BackupDayTests
                     frm.Button1.PerformClick()
                     Assert.Equal(String.Join("", Day()), File.ReadAllText(frm.SaveFileDialog1.FileName))
                     frm.btnDelete.PerformClick()
-                    Assert.Equal("0", frm.LblCount.Text)
+                    Assert.Equal("1", frm.LblCount.Text)
                     Assert.Empty(Messages)
                 End Sub)
     End Sub

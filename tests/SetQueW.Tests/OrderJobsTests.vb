@@ -108,6 +108,24 @@ Public Class OrderJobsTests
     End Sub
 
     <Fact>
+    Public Sub AssignFoliosByHandToBlankBillsOnlySkipsEveryFolioTheFileHolds()
+        Drive()
+        Directory.CreateDirectory("C:\Pos")
+        ' A sixth bill, transferred (character 99), keeps its folio as the raw text "002G".
+        Dim records() As String = Day(folios:={"000101", "", "000102", "W000", "000104", "002G"})
+        records(16) = records(16).Remove(98, 1).Insert(98, "T")
+        WriteFile("C:\pos\order1.que", records)
+        InChild(Sub()
+                    Dim frm As FrmSetQue = MainWindowWithDay()
+                    frm.ChkModAll.Checked = False
+                    frm.TxbLastFol.Text = "100"
+                    frm.BtnCalc.PerformClick()
+                    Assert.Equal(New Dictionary(Of Integer, String) From {{2, "000101"}, {5, "000103"}, {8, "000102"}, {11, "000105"}, {14, "000104"}, {17, "002G"}}, GridFolios(frm))
+                    Assert.Empty(Messages.Skip(1))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AutomaticAssignGivesDamagedAndBlankTheFoliosAfterTheUnbrokenRun()
         PrepareDay()
         InChild(Sub()
@@ -213,11 +231,18 @@ Public Class CardexTests
                     recCardex.Clear()
                     recCardex.AddRange({"00005,000000,000103,05,3030", "00011,2496000,000105,05,3031"})
                     Save_db_recCardex(Save_db_SetQue("261214"))
+                    ' A field still unset fails the insert; a count left unset is stored as NULL.
+                    folSNC_i = Nothing
+                    Assert.Equal(0, Save_db_SetQue("261215"))
+                    folSNC_i = "000100" : fols_i = Nothing
+                    Save_db_SetQue("261216")
                     Dim frm As New FrmCardex
                     frm.Show()
                     Assert.Equal("261214", frm.Dgv.Rows(0).Cells("Venta").Value)
-                    frm.Dgv.Rows(0).Selected = True
-                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.Dgv, {New DataGridViewCellEventArgs(1, 0)})
+                    For Each row As Integer In {1, 0}
+                        frm.Dgv.Rows(row).Selected = True
+                        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.Dgv, {New DataGridViewCellEventArgs(1, row)})
+                    Next
                     Assert.Equal("12/14/2026", frm.LblFechaVenta.Text)
                     Assert.Equal({"000101", "000104", "5", "000100", "000101", "000105", "5", "000106", "2", "Proceso: Automatico"},
                                  {frm.Lbl0.Text, frm.Lbl1.Text, frm.Lbl2.Text, frm.Lbl3.Text, frm.lbl4.Text, frm.lbl5.Text, frm.lbl6.Text, frm.lbl7.Text, frm.lbl8.Text, frm.Lbl9.Text})

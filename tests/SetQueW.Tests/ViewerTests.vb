@@ -73,6 +73,20 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub ViewerTakesTheArgumentsGivenAndTotalsADayWithoutBills()
+        PrepareDay()
+        WriteFile("C:\pos\order1.que", {Header(1)})
+        InChild(Sub()
+                    Dim viewer As New NotasQuev3
+                    viewer.Show()
+                    Assert.Equal(New Date(2026, 12, 14), viewer.DtpOrder.Value.Date)
+                    viewer.BtnCuentas.PerformClick()
+                    Assert.Equal({"0", "Venta Total: 0.00"}, {viewer.LblDgv1Count.Text, viewer.LblOrdTotalVta.Text})
+                    Assert.Empty(Messages)
+                End Sub, "Order1 localhost 1 0")
+    End Sub
+
+    <Fact>
     Public Sub PrintSendsTheSelectedOrdersReceiptToTheLanPrinter()
         PrepareDay()
         Dim printer As New PrinterStandIn
@@ -93,6 +107,29 @@ Public Class ViewerTests
         Assert.Contains("CIENTO DIECISEIS PESOS 00/100 M.N.", receipt)
         Assert.Contains(ChrW(29) & "kC" & ChrW(12) & "000101121426", receipt)
         Assert.Contains("GRACIAS POR SU VISITA", receipt)
+        Assert.EndsWith(ChrW(29) & "V1", receipt)
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptOfAnUnknownTerminalHoldsOnlyItsOrdersLines()
+        PrepareDay()
+        ' The first bill's payment is voided (character 30).
+        Dim records() As String = Day()
+        records(3) = records(3).Remove(29, 1).Insert(29, "V")
+        WriteFile("C:\pos\order1.que", records)
+        Dim printer As New PrinterStandIn
+        File.WriteAllLines("C:\POS\NQuePrn.dat", {"LAN,127.0.0.1," & printer.Port})
+        InChild(Sub()
+                    mPrnTerminal = "007"
+                    Dim viewer As New NotasQuev3
+                    viewer.Show()
+                    viewer.BtnCuentas.PerformClick()
+                    viewer.DgvOrder1.CurrentCell = viewer.DgvOrder1.Rows(0).Cells(0)
+                    viewer.Button9.PerformClick()
+                End Sub)
+        Dim receipt As String = printer.Job()
+        Assert.Contains("TACOS AL PASTOR", receipt)
+        Assert.DoesNotContain("101.00", receipt)
         Assert.EndsWith(ChrW(29) & "V1", receipt)
     End Sub
 
@@ -135,16 +172,23 @@ Public Class ViewerTests
     <Fact>
     Public Sub CatalogExportsImportsAndSelectsThePluTable()
         PrepareDay()
+        ' A LAN record, then a last record written only in part.
+        File.AppendAllText("C:\pos\pos-b", PosRecord(1, "0017", 15, "01", 23, "COCINA".PadRight(24), 47, "BARRA".PadLeft(24), 71, "TERRAZA".PadRight(24)) & New String(ChrW(0), 100), System.Text.Encoding.GetEncoding(28591))
         InChild(Sub()
                     ReadPOSB()
+                    Assert.Equal("TERRAZA".PadRight(24), dtPOSBLAN.Rows(0)("Line3"))
                     Dim catalog As New CatPOSB
                     catalog.Show()
                     catalog.BtnPlus.PerformClick()
                     Assert.Equal("2", catalog.LblCount.Text)
+                    dtPOSBPlus.Rows(0)("Long") = "TACOS, AL PASTOR"
                     catalog.BtnPLUsToCsv.PerformClick()
+                    File.AppendAllText(CurDir() & "\PosBPlus.csv", "00102,""AGUA""X,AGUA" & vbCrLf)
                     catalog.BtnCsvToPlu.PerformClick()
+                    Assert.Contains("will be skipped", Messages.Single())
                     Dim imported As DataTable = CType(catalog.DgvPosB.DataSource, DataTable)
-                    Assert.Equal({"00101", "TACOS", "TACOS AL PASTOR", "100", "1"}, {imported.Rows(0)("PLU"), imported.Rows(0)("Short"), imported.Rows(0)("Long"), imported.Rows(0)("Price1"), imported.Rows(0)("Tax")})
+                    Assert.Equal(2, imported.Rows.Count)
+                    Assert.Equal({"00101", "TACOS", "TACOS, AL PASTOR", "100", "1"}, {imported.Rows(0)("PLU"), imported.Rows(0)("Short"), imported.Rows(0)("Long"), imported.Rows(0)("Price1"), imported.Rows(0)("Tax")})
                     catalog.TxbQryRecs.Text = "PLU = '91101'"
                     catalog.BtnQryRecs.PerformClick()
                     Assert.Equal("1", catalog.LblCount.Text)
@@ -154,6 +198,10 @@ Public Class ViewerTests
                     Assert.Equal(16D, CDec(CType(catalog.DgvPosB.DataSource, DataTable).Rows(0)("Tax")))
                     catalog.BtnTerminales.PerformClick()
                     Assert.Equal("CAJA PRINCIPAL          ", CType(catalog.DgvPosB.DataSource, DataTable).Rows(0)("Name"))
+                    ' Without the POS's file the earlier copy is not read again.
+                    File.Delete("C:\pos\pos-b")
+                    ReadPOSB()
+                    Assert.True(mBolNoPos)
                 End Sub)
     End Sub
 End Class
