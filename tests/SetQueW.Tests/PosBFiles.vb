@@ -1,6 +1,6 @@
 ''' <summary>
-''' A POS-B file made for the tests, in the layout the parsers of VarsSubsFuncs.4 and .5 read:
-''' 256-byte records of zero bytes, text at 1-based byte positions, numbers little-endian.
+''' A POS-B file made for the tests, in the layout the parsers of VarsSubsFuncs.PosBTables and
+''' .PosBHexSncZip read: 256-byte records of zero bytes, text at 1-based byte positions, numbers little-endian.
 ''' </summary>
 Public Module PosBFiles
     Public Function LittleEndian(value As Integer, size As Integer) As String
