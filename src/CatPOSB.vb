@@ -85,7 +85,7 @@ Public Class CatPOSB
     ''' <summary>
     ''' Despite its name, this handles BtnLAN.
     ''' </summary>
-    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLAN.Click
+    Private Sub BtnLAN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLAN.Click
         DgvPosB.DataSource = Nothing
         FormatoDataGridView(False, True)
         DgvPosB.DataSource = dtPOSBLAN

@@ -16,7 +16,7 @@ Public Class FrmSQLiteList
     Private StrTmpDir As String
     Dim bolAlr As Boolean = False
 
-    Private Sub FrmSerialList_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FrmSQLiteList_Load(sender As Object, e As EventArgs) Handles Me.Load
         VarsSubsFuncs.GetResources()
         Fill_dgv()
 

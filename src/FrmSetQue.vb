@@ -153,7 +153,7 @@ Public Class FrmSetQue
     End Sub
 
     ' Lee Order a Que
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnLeeOrd.Click
+    Private Sub BtnLeeOrd_Click(sender As Object, e As EventArgs) Handles BtnLeeOrd.Click
         CargaOrderQuePosB()
     End Sub
 
@@ -298,26 +298,26 @@ Termina:
                     End If
                 Next
 
-                Dim row25 As DataRow = dtResult.NewRow()
-                row25("Folio") = row("Folio10")
-                row25("Cuenta") = row("Order")
-                row25("Terminal") = strTerm
-                row25("Hora") = row("Time")
+                Dim rowResult As DataRow = dtResult.NewRow()
+                rowResult("Folio") = row("Folio10")
+                rowResult("Cuenta") = row("Order")
+                rowResult("Terminal") = strTerm
+                rowResult("Hora") = row("Time")
                 ' If Date is shorter than 4 characters this throws, and the whole load fails
                 ' through the outer Catch.
-                row25("Dia") = CInt(row("Date").ToString.Substring(2, 2))
+                rowResult("Dia") = CInt(row("Date").ToString.Substring(2, 2))
 
                 If idxEmp.TryGetValue(row("PrimaryServer"), rwPlu) Then
-                    row25("Mesero") = rwPlu(1).ToString.Trim
+                    rowResult("Mesero") = rwPlu(1).ToString.Trim
                 Else
-                    row25("Mesero") = row("PrimaryServer").ToString
+                    rowResult("Mesero") = row("PrimaryServer").ToString
                 End If
-                row25("Total") = row("Charges")
-                row25("ExtRec") = row("RecPointerExt")
-                row25("Rec") = row("RecPointer")
-                row25("Pointer") = row("RecPointerExt") & row("RecPointer")
+                rowResult("Total") = row("Charges")
+                rowResult("ExtRec") = row("RecPointerExt")
+                rowResult("Rec") = row("RecPointer")
+                rowResult("Pointer") = row("RecPointerExt") & row("RecPointer")
 
-                dtResult.Rows.Add(row25)
+                dtResult.Rows.Add(rowResult)
                 If row("Folio10") = "" Then
                     intTotalSinFolio += 1
                 End If
@@ -541,7 +541,7 @@ Termina:
         TxbFolNonSet.Text = LeeNonSetSNC()
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles BtnCalc.Click
+    Private Sub BtnCalc_Click(sender As Object, e As EventArgs) Handles BtnCalc.Click
         AsignarFolios()
     End Sub
 
@@ -1005,7 +1005,7 @@ Termina:
     End Sub
 
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles ChkModAll.CheckedChanged
+    Private Sub ChkModAll_CheckedChanged(sender As Object, e As EventArgs) Handles ChkModAll.CheckedChanged
         If ChkModAll.Checked = True Then
             Label1.Text = "Folio Inicial:"
         Else
@@ -1151,7 +1151,7 @@ Termina:
 
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles BtnOrder.Click
+    Private Sub BtnOrder_Click(sender As Object, e As EventArgs) Handles BtnOrder.Click
         mBolReadQue = False
         Dim frm1 As New NotasQuev3
         frm1.Show()

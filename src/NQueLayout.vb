@@ -152,7 +152,7 @@ Public Class NQueLayout
     ''' Handles MyBase.Load wires this handler, so its name does not need to match the form's name.
     ''' The first view matches Button1, the order record.
     ''' </summary>
-    Private Sub FrmLayout_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub NQueLayout_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         TextBox1.Text = strRecord
         ' Places the caret at the first character with nothing selected, so the text opens at the
         ' top without highlighting.

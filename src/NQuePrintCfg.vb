@@ -18,9 +18,9 @@ Public Class NQuePrintCfg
             cboParity.Items.Add(SingleParity)
         Next
         Dim Stops() As String = [Enum].GetNames(GetType(StopBits))
-        Dim stop_Renamed As String
-        For Each stop_Renamed In Stops
-            cboStop.Items.Add(stop_Renamed)
+        Dim stopBit As String
+        For Each stopBit In Stops
+            cboStop.Items.Add(stopBit)
         Next
 
         ' Defaults for a new serial setup; only the COM branch below overwrites them. Each string

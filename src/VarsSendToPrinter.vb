@@ -963,14 +963,14 @@ Module VarsSendToPrinter
 
     Sub CodigoBarras(ByVal num As String)
 
-        Dim intAlto As Integer
+        Dim intAncho As Integer
 
-        intAlto = 3
+        intAncho = 3
         ' GS h sets the bar height in dots. 'P' is 80, so bars are 80 dots tall.
         strText = h1D & "h" & "P"
         PrintNoEnter(strText)
         ' pixeles de ancho
-        strText = h1D & "w" & Chr(intAlto)
+        strText = h1D & "w" & Chr(intAncho)
         PrintNoEnter(strText)
 
         ' posicion del texto
