@@ -13,7 +13,7 @@ Public Class SelvinixCryptography
     ' decryptor
     Private decryptor As ICryptoTransform
     ' 256-bit AES KEY data (placeholder)
-    Private KEY_128() As Byte = New Byte(31) {}
+    Private KEY_256() As Byte = New Byte(31) {}
     ' 128-bit IV data (placeholder)
     Private IV_128() As Byte = New Byte(15) {}
 
@@ -77,15 +77,15 @@ Public Class SelvinixCryptography
 
     Public Sub PrepKey(ByVal strKey As String)
         ' get KEY and IV
-        KEY_128 = System.Text.Encoding.UTF8.GetBytes("PLACEHOLDER.KEY.FOR.AES.256.BITS")
+        KEY_256 = System.Text.Encoding.UTF8.GetBytes("PLACEHOLDER.KEY.FOR.AES.256.BITS")
         IV_128 = System.Text.Encoding.UTF8.GetBytes(strKey)
 
         ' create RijndaelManaged class
         Dim aesAlg As New RijndaelManaged With {.Mode = CipherMode.CBC}
         enc = New System.Text.UTF8Encoding
         ' create ecnryptor
-        encryptor = aesAlg.CreateEncryptor(KEY_128, IV_128)
-        decryptor = aesAlg.CreateDecryptor(KEY_128, IV_128)
+        encryptor = aesAlg.CreateEncryptor(KEY_256, IV_128)
+        decryptor = aesAlg.CreateDecryptor(KEY_256, IV_128)
     End Sub
 
     Public Function ConvertStrToBase64(ByVal str As String) As String

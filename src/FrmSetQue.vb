@@ -394,7 +394,7 @@ Termina:
                 Dim arrLines() As String = File.ReadAllLines(strDatFile)
                 ' A blank server line falls back to this machine's host name.
                 If arrLines(0) = String.Empty Then
-                    arrLines(0) = System.Net.Dns.GetHostName.ToString
+                    arrLines(0) = System.Net.Dns.GetHostName
                 End If
 
                 strServerName = arrLines(0)
@@ -431,7 +431,7 @@ Termina:
             Try
                 Dim arrLines() As String = File.ReadAllLines(strDatFile)
                 If arrLines(0) = String.Empty Then
-                    arrLines(0) = System.Net.Dns.GetHostName.ToString
+                    arrLines(0) = System.Net.Dns.GetHostName
                 End If
 
                 strServerName = arrLines(0)
@@ -1415,27 +1415,27 @@ Termina:
         Try
             Dim yyf As String = "C:\Pos\yy.bat"
             If File.Exists(yyf) = True Then
-                Dim lstFol1 As List(Of String) = File.ReadAllLines(yyf, System.Text.Encoding.GetEncoding(850)).ToList
+                Dim lstYYLines As List(Of String) = File.ReadAllLines(yyf, System.Text.Encoding.GetEncoding(850)).ToList
                 ' Only the backward scan below detects an existing SetQueW line placed after
                 ' ":exit".
-                If lstFol1.Contains("setquew").ToString.ToLower = True Then
+                If lstYYLines.Contains("setquew") Then
                     MsgBox("Proceso ya en las rutinas de cierre!!")
                 Else
-                    For ctr = lstFol1.Count - 1 To 0 Step -1
-                        If lstFol1(ctr).StartsWith(":exit") Then
+                    For ctr = lstYYLines.Count - 1 To 0 Step -1
+                        If lstYYLines(ctr).StartsWith(":exit") Then
                             ' The line is inserted right after the last ":exit" line. The
                             ' %mo%%da%%yr% order matches the MMDDAA argument parsed at load.
-                            lstFol1.Insert(ctr + 1, "SetQueW.exe %mo%%da%%yr%")
-                            Dim versionp As String = System.Reflection.Assembly.GetExecutingAssembly.Location
+                            lstYYLines.Insert(ctr + 1, "SetQueW.exe %mo%%da%%yr%")
+                            Dim strExePath As String = System.Reflection.Assembly.GetExecutingAssembly.Location
                             Try
-                                File.Copy(versionp, "C:\Pos\" & Path.GetFileName(versionp).ToString, True)
+                                File.Copy(strExePath, "C:\Pos\" & Path.GetFileName(strExePath), True)
                             Catch ex As Exception
                             End Try
-                            File.WriteAllLines(yyf, lstFol1.ToArray, System.Text.Encoding.GetEncoding(850))
+                            File.WriteAllLines(yyf, lstYYLines.ToArray, System.Text.Encoding.GetEncoding(850))
                             MsgBox("Proceso SetQueW Agregada a las rutinas de cierre.")
                             Exit For
                         Else
-                            If lstFol1(ctr).ToString.ToLower.StartsWith("setquew") Then
+                            If lstYYLines(ctr).ToLower.StartsWith("setquew") Then
                                 MsgBox("Proceso ya en las rutinas de cierre!")
                                 Exit Sub
                             End If
@@ -1564,10 +1564,10 @@ Termina:
     Function YYRead() As Boolean
         Dim yyf As String = "C:\Pos\yy.bat"
         If File.Exists(yyf) = True Then
-            Dim lstFol1 As List(Of String) = File.ReadAllLines(yyf, System.Text.Encoding.GetEncoding(850)).ToList
+            Dim lstYYLines As List(Of String) = File.ReadAllLines(yyf, System.Text.Encoding.GetEncoding(850)).ToList
 
-            For ctr = lstFol1.Count - 1 To 0 Step -1
-                If lstFol1(ctr).ToString.ToLower.StartsWith("setquew") Then
+            For ctr = lstYYLines.Count - 1 To 0 Step -1
+                If lstYYLines(ctr).ToLower.StartsWith("setquew") Then
                     Return False
                 End If
             Next

@@ -162,7 +162,7 @@ Partial Module VarsSubsFuncs
         Dim strHex As String
         Try
             While Data.Length > 0
-                strHex = Hex(Asc(Data.Substring(0, 1).ToString()))
+                strHex = Hex(Asc(Data.Substring(0, 1)))
                 Data = Data.Substring(1)
                 If strHex.Length < 2 Then
                     strReturn = strReturn + "0" + strHex

@@ -530,10 +530,9 @@ Partial Module VarsSubsFuncs
         Try
             mlstResourceFiles.Clear()
             For Each rsrc As DictionaryEntry In My.Resources.ResourceManager.GetResourceSet(CultureInfo.CurrentCulture, True, True).OfType(Of Object)()
-                Dim strFileName As String = rsrc.Key.ToString
                 ' Every underscore in the key becomes a dot, so a key z7za_exe is written as
                 ' z7za.exe.
-                strFileName = rsrc.Key.ToString.Replace("_", ".")
+                Dim strFileName As String = rsrc.Key.ToString.Replace("_", ".")
                 ' Files already on disk are never overwritten, and only files written in this run
                 ' are listed in mlstResourceFiles.
                 If Not File.Exists(CurDir() & "\" & strFileName) Then
