@@ -582,7 +582,7 @@ ByVal Data() As Byte)
                 GetResources()
             End If
 
-            Dim prProceso As New Process, strConsole As String, strConsoleErr As String, strComando7z As String
+            Dim prProceso As New Process, strComando7z As String
             mStr7zMsg = String.Empty
             mStr7zMsgError = String.Empty
             ' Adds to a zip archive at maximum compression (-mx9) with up to 30 threads. -bb2
@@ -630,7 +630,7 @@ ByVal Data() As Byte)
                 GetResources()
             End If
 
-            Dim prProceso As New Process, strConsole As String, strConsoleErr As String, strComando7z As String
+            Dim prProceso As New Process, strComando7z As String
             mStr7zMsg = String.Empty
             mStr7zMsgError = String.Empty
             ' The e command extracts without folder paths, so files land flat in strDest. -y
