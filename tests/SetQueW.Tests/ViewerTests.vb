@@ -54,6 +54,8 @@ Public Class ViewerTests
                     Dim viewer As New NotasQuev3
                     viewer.Show()
                     Assert.Equal(16, viewer.DgvOrder1.Rows.Count)
+                    viewer.BtnDGV1ToCSV.PerformClick()
+                    Assert.Equal({"listOrderQ"}.Concat(Day().Select(Function(r) r.TrimEnd(vbCr, vbLf))), File.ReadAllLines(CurDir() & "\DGV1.csv"))
                     viewer.BtnCuentas.PerformClick()
                     Assert.Equal("5", viewer.LblDgv1Count.Text)
                     Assert.Equal("Venta Total: 510.00", viewer.LblOrdTotalVta.Text)
